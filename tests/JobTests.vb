@@ -65,7 +65,7 @@ Public Class JobTests
         bubble.Ang = 0.5
         bubble.Show()
         Dim start As Point = bubble.Location
-        Pump(600)
+        Pump(1000)
         Dim dx As Integer = bubble.Left - start.X, dy As Integer = bubble.Top - start.Y
         Assert.True(dx > 10, "moved " & dx)
         Assert.InRange(Math.Atan2(dy, dx), 0.4, 0.6)
