@@ -41,7 +41,7 @@ Public Class frmMain
                 k.SetBitmap(My.Resources.Yellow)
             End If
             ' Once TotalBub reaches the number typed in the box, no more bubbles are shown.
-            If TotalBub < txtBubbles.Text Then
+            If TotalBub < Val(txtBubbles.Text) Then
                 ' 1.57 is roughly pi/2, so Ang falls between 0 and just under 1.57.
                 k.Ang = 1.57 * r.NextDouble
                 k.Show()

@@ -32,6 +32,11 @@ Public Class JobTests
     <Fact>
     Public Sub PreviewShowsAsManyBubblesAsTheBoxSaysAndTheMouseEndsIt()
         Cursor.Position = New Point(300, 300)
+        ' A box that holds no number shows no bubbles, and that screen saver too waits for the mouse.
+        Dim idle As New frmMain
+        idle.Show()
+        idle.txtBubbles.Text = "abc"
+        idle.btnPreview.PerformClick()
         Dim main As New frmMain
         main.Show()
         main.txtBubbles.Text = "2"
@@ -44,7 +49,7 @@ Public Class JobTests
 
         Cursor.Position = New Point(320, 300)
         Pump(800)
-        Assert.True(main.IsDisposed)
+        Assert.True(main.IsDisposed AndAlso idle.IsDisposed)
         Assert.False(main.Timer1.Enabled)
         bubbles.ForEach(Sub(bubble) bubble.Close())
     End Sub
