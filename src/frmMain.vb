@@ -4,7 +4,7 @@ Public Class frmMain
     Dim MposT As Integer
     Dim k As PerPixelAlphaForm
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 
