@@ -2,7 +2,7 @@ Public Class frmMain
     Dim TotalBub As Integer = 0
     Dim MposL As Integer
     Dim MposT As Integer
-    Dim k As PerPixelAlphaForm
+    Dim bubbleForm As PerPixelAlphaForm
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -15,39 +15,39 @@ Public Class frmMain
             Timer1.Enabled = False
             Me.Close()
         Else
-            k = New PerPixelAlphaForm
+            bubbleForm = New PerPixelAlphaForm
             Dim r As New Random
-            Dim bubble As Double = r.NextDouble
+            Dim draw As Double = r.NextDouble
 
             ' The first eight colours each get a 10% share of the draw, and Yellow takes the
             ' remaining 20%.
-            If bubble < 0.1 Then
-                k.SetBitmap(My.Resources.Blue)
-            ElseIf bubble < 0.2 Then
-                k.SetBitmap(My.Resources.Green)
-            ElseIf bubble < 0.3 Then
-                k.SetBitmap(My.Resources.Orange)
-            ElseIf bubble < 0.4 Then
-                k.SetBitmap(My.Resources.Other1)
-            ElseIf bubble < 0.5 Then
-                k.SetBitmap(My.Resources.Other2)
-            ElseIf bubble < 0.6 Then
-                k.SetBitmap(My.Resources.Pink)
-            ElseIf bubble < 0.7 Then
-                k.SetBitmap(My.Resources.Red)
-            ElseIf bubble < 0.8 Then
-                k.SetBitmap(My.Resources.Violate)
+            If draw < 0.1 Then
+                bubbleForm.SetBitmap(My.Resources.Blue)
+            ElseIf draw < 0.2 Then
+                bubbleForm.SetBitmap(My.Resources.Green)
+            ElseIf draw < 0.3 Then
+                bubbleForm.SetBitmap(My.Resources.Orange)
+            ElseIf draw < 0.4 Then
+                bubbleForm.SetBitmap(My.Resources.Other1)
+            ElseIf draw < 0.5 Then
+                bubbleForm.SetBitmap(My.Resources.Other2)
+            ElseIf draw < 0.6 Then
+                bubbleForm.SetBitmap(My.Resources.Pink)
+            ElseIf draw < 0.7 Then
+                bubbleForm.SetBitmap(My.Resources.Red)
+            ElseIf draw < 0.8 Then
+                bubbleForm.SetBitmap(My.Resources.Violate)
             Else
-                k.SetBitmap(My.Resources.Yellow)
+                bubbleForm.SetBitmap(My.Resources.Yellow)
             End If
             ' Once TotalBub reaches the number typed in the box, no more bubbles are shown.
             If TotalBub < Val(txtBubbles.Text) Then
                 ' 1.57 is roughly pi/2, so Ang falls between 0 and just under 1.57.
-                k.Ang = 1.57 * r.NextDouble
-                k.Show()
+                bubbleForm.Ang = 1.57 * r.NextDouble
+                bubbleForm.Show()
                 TotalBub = TotalBub + 1
             End If
-            k = Nothing
+            bubbleForm = Nothing
         End If
     End Sub
 
